@@ -66,9 +66,11 @@ Public Class frmMain
         'open up a session to QuickBooks for time entry manipulations
         QDBMain.OpenConnectionBeginSession()
 
-        'get employees and payroll items from QuickBooks
+        'get employees, payroll items, customers and service items from QuickBooks
         GetEmployees()
         GetPayrollItems()
+        GetCustomers()
+        GetServiceItems()
 
     End Sub
 
