@@ -85,8 +85,10 @@ Module QBDAddTime
 
                 MsgSet.Attributes.OnError = ENRqOnError.roeContinue
 
-                ' The response set is not read, so only exceptions reach the message box below.
-                qbSessionManager.DoRequests(MsgSet)
+                ' A request that QuickBooks refuses is reported in the message box below, like an
+                ' exception.
+                Dim Response = qbSessionManager.DoRequests(MsgSet).ResponseList.GetAt(0)
+                If Response.StatusSeverity = "Error" Then Throw New Exception(Response.StatusMessage)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error")

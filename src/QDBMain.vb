@@ -108,8 +108,8 @@ Module QDBMain
                 'before we return.
                 If booSessionBegun Then qbSessionManager.EndSession()
                 ' Only EndSession depends on the flag here. CloseConnection runs on this path
-                ' whether or not a session was begun.
-                qbSessionManager.CloseConnection()
+                ' whether or not a session was begun, once the session manager was created.
+                If qbSessionManager IsNot Nothing Then qbSessionManager.CloseConnection()
                 End
             End If
 

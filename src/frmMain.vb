@@ -85,6 +85,8 @@ Public Class frmMain
         ' Only one request was appended, so its response is at index 0.
         Dim qbCustomerList As Interop.QBFC13.ICustomerRetList = QDBMain.qbSessionManager.DoRequests(QDBMain.msgSetRequest).ResponseList.GetAt(0).Detail
         Dim x As Interop.QBFC13.ICustomerRet
+        ' A query that finds no records returns no list.
+        If qbCustomerList Is Nothing Then Exit Sub
         For i As Long = 0 To qbCustomerList.Count - 1
             x = qbCustomerList.GetAt(i)
 
@@ -109,6 +111,8 @@ Public Class frmMain
         QDBMain.msgSetRequest.AppendItemServiceQueryRq()
         Dim qbServiceItemList As Interop.QBFC13.IItemServiceRetList = QDBMain.qbSessionManager.DoRequests(QDBMain.msgSetRequest).ResponseList.GetAt(0).Detail
         Dim x As Interop.QBFC13.IItemServiceRet
+        ' A query that finds no records returns no list.
+        If qbServiceItemList Is Nothing Then Exit Sub
         For i As Long = 0 To qbServiceItemList.Count - 1
             x = qbServiceItemList.GetAt(i)
 
@@ -130,6 +134,8 @@ Public Class frmMain
         QDBMain.msgSetRequest.AppendPayrollItemWageQueryRq()
         Dim qbPayrollItemWageList As Interop.QBFC13.IPayrollItemWageRetList = QDBMain.qbSessionManager.DoRequests(QDBMain.msgSetRequest).ResponseList.GetAt(0).Detail
         Dim x As Interop.QBFC13.IPayrollItemWageRet
+        ' A query that finds no records returns no list.
+        If qbPayrollItemWageList Is Nothing Then Exit Sub
         For i As Long = 0 To qbPayrollItemWageList.Count - 1
             x = qbPayrollItemWageList.GetAt(i)
 
@@ -151,12 +157,14 @@ Public Class frmMain
         QDBMain.msgSetRequest.AppendEmployeeQueryRq()
         Dim qbEmployeeList As Interop.QBFC13.IEmployeeRetList = QDBMain.qbSessionManager.DoRequests(QDBMain.msgSetRequest).ResponseList.GetAt(0).Detail
         Dim x As Interop.QBFC13.IEmployeeRet
+        ' A query that finds no records returns no list.
+        If qbEmployeeList Is Nothing Then Exit Sub
         For i As Long = 0 To qbEmployeeList.Count - 1
             x = qbEmployeeList.GetAt(i)
 
-            ' An employee is skipped when FirstName or ListID is missing. The name is then built
-            ' as "last, first".
-            If x Is Nothing Or x.FirstName Is Nothing Or x.ListID Is Nothing Then
+            ' An employee is skipped when FirstName, LastName or ListID is missing. The name is
+            ' then built as "last, first".
+            If x Is Nothing Or x.FirstName Is Nothing Or x.LastName Is Nothing Or x.ListID Is Nothing Then
                 Continue For
             Else
                 Dim qbEmployee As New QBDAddTime.QBDEmployee
@@ -201,8 +209,9 @@ Public Class frmMain
 
         'open the time cards export file
         ofdBrowse.Filter = "csv files (*.csv)|*.csv"
-        ofdBrowse.ShowDialog()
-        ' A non-zero length converts to True. The ShowDialog result is not checked.
+        ' A cancelled dialog keeps the last file name, so only a file chosen with OK is read.
+        If ofdBrowse.ShowDialog() <> DialogResult.OK Then Exit Sub
+        ' A non-zero length converts to True.
         If ofdBrowse.FileName.Length Then
             ReadExportFile(ofdBrowse.FileName)
         End If
@@ -210,8 +219,8 @@ Public Class frmMain
 
     ''' <summary>
     ''' This rebuilds both lists and the grid from one export file and checks every name against
-    ''' QuickBooks. Send is enabled only when the whole file parses. The early exits leave Send as
-    ''' it was.
+    ''' QuickBooks. Send is enabled only when the whole file parses. The early exits, except the one
+    ''' for a malformed line, leave Send as it was.
     ''' </summary>
     Private Sub ReadExportFile(FileName As String)
         Try
@@ -313,10 +322,9 @@ Public Class frmMain
                             Dim SELLATIXTimeCardEntry As New SELLATIXTimeCardEntry
                             SELLATIXTimeCardEntry.EmployeeName = EmployeeName
                             SELLATIXTimeCardEntry.EmployeeNumber = EmployeeNumber
-                            ' CDate follows the current Windows culture, so a value like 03/04 is
-                            ' read month-first under a US culture. An unparsable date throws to
-                            ' the outer handler.
-                            SELLATIXTimeCardEntry.EntryDate = CDate(EntryDate)
+                            ' The date is read day-first, as the export writes it, whatever the
+                            ' Windows culture. An unparsable date throws to the outer handler.
+                            SELLATIXTimeCardEntry.EntryDate = Date.ParseExact(EntryDate, "d/M/yyyy", Globalization.CultureInfo.InvariantCulture)
                             ' Val always reads a period as the decimal point and stops at the
                             ' first non-numeric character. "7.5" gives 7.5, "8h" gives 8, and an
                             ' empty field gives 0.
@@ -334,6 +342,7 @@ Public Class frmMain
                         lineNum += 1
                     Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
                         MsgBox("There was a problem reading the time cards export file, please download again from ZenlaNor.com and retry")
+                        butSendToQuickBooks.Enabled = False
                         Exit Sub
                     End Try
                 End While

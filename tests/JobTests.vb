@@ -5,7 +5,7 @@ Public Class JobTests
 
     Private Shared ReadOnly PayrollItems As String() = {"Hourly", "Overtime (x1.5) hourly", "Double-time hourly", "Triple-time hourly", "Hourly Vacation", "Hourly Holiday", "Hourly Sick", "Hourly Personal"}
     Private Const Header As String = "Employee Name,Employee Number,Date,Total Hours,Regular Hours,Overtime 1 Hours,Overtime 2 Hours,Overtime 3 Hours,Vacation Hours,Holiday Hours,Sick Hours,Personal Hours"
-    Private Const JaneRow As String = """Smith, Jane"",101,12/12/2026,8.75,7.5,1.25,0,0,0,0,0,0"
+    Private Const JaneRow As String = """Smith, Jane"",101,03/12/2026,8.75,7.5,1.25,0,0,0,0,0,0"
     Private Const JohnRow As String = """Doe, John"",102,12/12/2026,8,8,0,0,0,0,0,0,0"
     Private Const GhostRow As String = """Nobody, Ghost"",103,12/12/2026,4,4,0,0,0,0,0,0,0"
 
@@ -16,7 +16,7 @@ Public Class JobTests
     Public Sub New()
         Directory.CreateDirectory(Folder)
         File.WriteAllText(CompanyFile, "<Company>" &
-            "<Employee ListID='80000001-1' FirstName='Jane' LastName='Smith' /><Employee ListID='80000002-1' FirstName='John' LastName='Doe' />" &
+            "<Employee ListID='80000003-1' FirstName='Cher' /><Employee ListID='80000001-1' FirstName='Jane' LastName='Smith' /><Employee ListID='80000002-1' FirstName='John' LastName='Doe' />" &
             String.Concat(PayrollItems.Select(Function(name, i) $"<PayrollItemWage ListID='9000000{i + 1}-1' Name='{name}' />")) &
             "<Customer ListID='70000001-1' Name='Acme Corp' /><ItemService ListID='60000001-1' Name='Consulting' /></Company>")
         Environment.SetEnvironmentVariable("QB_COMPANY_FILE", CompanyFile)
@@ -78,6 +78,7 @@ Public Class JobTests
 
     <Fact>
     Sub StartLoadsEmployeesAndPayrollItemsFromQuickBooks()
+        ' Cher, with no last name, is skipped.
         Assert.Equal({"smith, jane", "doe, john"}, QBDAddTime.QBDEmployeeList.Select(Function(e) e.Name))
         Assert.Equal("80000001-1", QBDAddTime.QBDEmployeeList(0).ListID)
         Assert.Equal(PayrollItems.Select(Function(name) name.ToLower), QBDAddTime.QBDPayrollItemWageList.Select(Function(p) p.Name))
@@ -101,6 +102,11 @@ Public Class JobTests
             End Sub)
         Assert.Equal(1, Main.grdTimeCards.Rows.Count)
         Assert.True(Main.butSendToQuickBooks.Enabled)
+
+        ' Cancelling the dialog after a send reads nothing again.
+        Run(Sub() Main.butSendToQuickBooks.PerformClick())
+        Run(Sub() Main.butBrowse.PerformClick(), Sub(dialog) dialog.Close())
+        Assert.False(Main.butSendToQuickBooks.Enabled)
     End Sub
 
     <Fact>
@@ -108,6 +114,11 @@ Public Class JobTests
         Assert.Equal({"This does not appear to be the time card export from ZenlaNor.com"}, Drop(Write("wrong.csv", "Name,Number,Date,Total,Regular,OT1,OT2,OT3,Vacation,Holiday,Sick,Personal", JaneRow)))
         Assert.False(Main.butSendToQuickBooks.Enabled)
         Assert.Equal({"Please select a csv(excel) file"}, Drop(Write("export.txt", Header, JaneRow)))
+        Assert.False(Main.butSendToQuickBooks.Enabled)
+
+        ' A malformed line, read after a good file, disables Send again.
+        Drop(Export(JaneRow))
+        Assert.Equal({"There was a problem reading the time cards export file, please download again from ZenlaNor.com and retry"}, Drop(Export(JaneRow, """Doe, John,102,12/12/2026,8,8,0,0,0,0,0,0")))
         Assert.False(Main.butSendToQuickBooks.Enabled)
 
         ' A row short of fields, read after a good file, disables Send again.
@@ -133,21 +144,27 @@ Public Class JobTests
 
     <Fact>
     Sub SendSavesEachHourColumnAsATimeEntryInTheCompanyFile()
-        Drop(Export(JaneRow, GhostRow))
-        Assert.Empty(Run(Sub() Main.butSendToQuickBooks.PerformClick()))
+        Drop(Export(JaneRow, GhostRow, JohnRow))
+        ' John is deleted from QuickBooks after the file is read, so QuickBooks refuses each of his entries.
+        Dim company = XDocument.Load(CompanyFile)
+        company.Root.Elements("Employee").Single(Function(employee) employee.@FirstName = "John").Remove()
+        company.Save(CompanyFile)
+        Dim errors = Run(Sub() Main.butSendToQuickBooks.PerformClick())
+        Assert.Equal(8, errors.Count)
+        Assert.All(errors, Sub(message) Assert.Contains("invalid reference", message))
 
-        ' Ghost is not in QuickBooks, so only Jane's card adds its eight entries.
+        ' Ghost is not in QuickBooks, so only Jane's card adds its eight entries, on her day-first date.
         Dim entries = XDocument.Load(CompanyFile).Root.Elements("TimeTracking").ToList
         Assert.Equal(8, entries.Count)
         Assert.All(entries, Sub(entry)
-                                Assert.Equal("2026-12-12", entry.@TxnDate)
+                                Assert.Equal("2026-12-03", entry.@TxnDate)
                                 Assert.Equal("80000001-1", entry.@EntityListID)
                             End Sub)
         Dim duration = Function(payrollItem As String) entries.Single(Function(entry) entry.@PayrollItemWageListID = payrollItem).@Duration
         Assert.Equal("PT7H30M0S", duration("90000001-1"))
         Assert.Equal("PT1H15M0S", duration("90000002-1"))
         Assert.Equal("PT0H0M0S", duration("90000008-1"))
-        Assert.Equal("Done, 2 time cards sent to QuickBooks", Main.lblProgress.Text)
+        Assert.Equal("Done, 3 time cards sent to QuickBooks", Main.lblProgress.Text)
     End Sub
 
     <Fact>

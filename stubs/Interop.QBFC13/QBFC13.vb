@@ -48,7 +48,9 @@ Public Class QBSessionManager
     End Function
 
     ''' <summary>
-    ''' Answers every appended request in order, from the company file as it is now.
+    ''' Answers every appended request in order, from the company file as it is now. A query that
+    ''' finds no records answers with no list; a time entry whose employee or payroll item is not
+    ''' in the file is refused with an error status.
     ''' </summary>
     Public Function DoRequests(request As IMsgSetRequest) As MsgSetResponse
         If CompanyFile Is Nothing Then Throw New COMException("No session with QuickBooks has been begun.")
@@ -58,7 +60,11 @@ Public Class QBSessionManager
         For Each rq In CType(request, MsgSetRequest).Requests
             Dim timeAdd = TryCast(rq, TimeTrackingAdd)
             If timeAdd Is Nothing Then
-                response.ResponseList.Add(New Response With {.Detail = New RetList(company.Root.Elements(CStr(rq)))})
+                Dim records = company.Root.Elements(CStr(rq)).ToList
+                response.ResponseList.Add(New Response With {.Detail = If(records.Count = 0, Nothing, New RetList(records))})
+            ElseIf Not company.Root.Elements("Employee").Any(Function(e) e.@ListID = timeAdd.EntityRef.ListID.GetValue) OrElse
+                   Not company.Root.Elements("PayrollItemWage").Any(Function(p) p.@ListID = timeAdd.PayrollItemWageRef.ListID.GetValue) Then
+                response.ResponseList.Add(New Response With {.StatusSeverity = "Error", .StatusMessage = "The time entry has an invalid reference to an employee or payroll item."})
             Else
                 company.Root.Add(timeAdd.ToElement)
                 response.ResponseList.Add(New Response)
@@ -143,6 +149,8 @@ End Class
 
 Public Class Response
     Public Property Detail As Object
+    Public Property StatusSeverity As String = "Info"
+    Public Property StatusMessage As String = "Status OK"
 End Class
 
 ''' <summary>
