@@ -71,7 +71,7 @@ Module QBDAddTime
                 Dim intMinutes As Int16 = Convert.ToInt16((Hours - Math.Truncate(Hours)) * 60)
 
                 ' This builds its own qbXML 12.0 request set instead of using the 2.0
-                ' msgSetRequest from QDBMain.
+                ' msgSetRequest from QBDMain.
                 Dim MsgSet As IMsgSetRequest = qbSessionManager.CreateMsgSetRequest("US", 12, 0)
 
                 Dim TimeTrackingAddRq As ITimeTrackingAdd = MsgSet.AppendTimeTrackingAddRq()

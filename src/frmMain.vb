@@ -64,7 +64,7 @@ Public Class frmMain
         butSendToQuickBooks.Enabled = False
 
         'open up a session to QuickBooks for time entry manipulations
-        QDBMain.OpenConnectionBeginSession()
+        QBDMain.OpenConnectionBeginSession()
 
         'get employees, payroll items, customers and service items from QuickBooks
         GetEmployees()
@@ -79,11 +79,11 @@ Public Class frmMain
     ''' entries. The same holds for the other Get methods.
     ''' </summary>
     Public Sub GetCustomers()
-        QDBMain.msgSetRequest.ClearRequests()
-        QDBMain.msgSetRequest.Attributes.OnError = Interop.QBFC13.ENRqOnError.roeContinue
-        QDBMain.msgSetRequest.AppendCustomerQueryRq()
+        QBDMain.msgSetRequest.ClearRequests()
+        QBDMain.msgSetRequest.Attributes.OnError = Interop.QBFC13.ENRqOnError.roeContinue
+        QBDMain.msgSetRequest.AppendCustomerQueryRq()
         ' Only one request was appended, so its response is at index 0.
-        Dim qbCustomerList As Interop.QBFC13.ICustomerRetList = QDBMain.qbSessionManager.DoRequests(QDBMain.msgSetRequest).ResponseList.GetAt(0).Detail
+        Dim qbCustomerList As Interop.QBFC13.ICustomerRetList = QBDMain.qbSessionManager.DoRequests(QBDMain.msgSetRequest).ResponseList.GetAt(0).Detail
         Dim x As Interop.QBFC13.ICustomerRet
         ' A query that finds no records returns no list.
         If qbCustomerList Is Nothing Then Exit Sub
@@ -106,10 +106,10 @@ Public Class frmMain
     End Sub
 
     Public Sub GetServiceItems()
-        QDBMain.msgSetRequest.ClearRequests()
-        QDBMain.msgSetRequest.Attributes.OnError = Interop.QBFC13.ENRqOnError.roeContinue
-        QDBMain.msgSetRequest.AppendItemServiceQueryRq()
-        Dim qbServiceItemList As Interop.QBFC13.IItemServiceRetList = QDBMain.qbSessionManager.DoRequests(QDBMain.msgSetRequest).ResponseList.GetAt(0).Detail
+        QBDMain.msgSetRequest.ClearRequests()
+        QBDMain.msgSetRequest.Attributes.OnError = Interop.QBFC13.ENRqOnError.roeContinue
+        QBDMain.msgSetRequest.AppendItemServiceQueryRq()
+        Dim qbServiceItemList As Interop.QBFC13.IItemServiceRetList = QBDMain.qbSessionManager.DoRequests(QBDMain.msgSetRequest).ResponseList.GetAt(0).Detail
         Dim x As Interop.QBFC13.IItemServiceRet
         ' A query that finds no records returns no list.
         If qbServiceItemList Is Nothing Then Exit Sub
@@ -129,10 +129,10 @@ Public Class frmMain
     End Sub
 
     Public Sub GetPayrollItems()
-        QDBMain.msgSetRequest.ClearRequests()
-        QDBMain.msgSetRequest.Attributes.OnError = Interop.QBFC13.ENRqOnError.roeContinue
-        QDBMain.msgSetRequest.AppendPayrollItemWageQueryRq()
-        Dim qbPayrollItemWageList As Interop.QBFC13.IPayrollItemWageRetList = QDBMain.qbSessionManager.DoRequests(QDBMain.msgSetRequest).ResponseList.GetAt(0).Detail
+        QBDMain.msgSetRequest.ClearRequests()
+        QBDMain.msgSetRequest.Attributes.OnError = Interop.QBFC13.ENRqOnError.roeContinue
+        QBDMain.msgSetRequest.AppendPayrollItemWageQueryRq()
+        Dim qbPayrollItemWageList As Interop.QBFC13.IPayrollItemWageRetList = QBDMain.qbSessionManager.DoRequests(QBDMain.msgSetRequest).ResponseList.GetAt(0).Detail
         Dim x As Interop.QBFC13.IPayrollItemWageRet
         ' A query that finds no records returns no list.
         If qbPayrollItemWageList Is Nothing Then Exit Sub
@@ -152,10 +152,10 @@ Public Class frmMain
     End Sub
 
     Public Sub GetEmployees()
-        QDBMain.msgSetRequest.ClearRequests()
-        QDBMain.msgSetRequest.Attributes.OnError = Interop.QBFC13.ENRqOnError.roeContinue
-        QDBMain.msgSetRequest.AppendEmployeeQueryRq()
-        Dim qbEmployeeList As Interop.QBFC13.IEmployeeRetList = QDBMain.qbSessionManager.DoRequests(QDBMain.msgSetRequest).ResponseList.GetAt(0).Detail
+        QBDMain.msgSetRequest.ClearRequests()
+        QBDMain.msgSetRequest.Attributes.OnError = Interop.QBFC13.ENRqOnError.roeContinue
+        QBDMain.msgSetRequest.AppendEmployeeQueryRq()
+        Dim qbEmployeeList As Interop.QBFC13.IEmployeeRetList = QBDMain.qbSessionManager.DoRequests(QBDMain.msgSetRequest).ResponseList.GetAt(0).Detail
         Dim x As Interop.QBFC13.IEmployeeRet
         ' A query that finds no records returns no list.
         If qbEmployeeList Is Nothing Then Exit Sub
@@ -183,7 +183,7 @@ Public Class frmMain
     ''' The session opened in Load is ended here, however the form is closed.
     ''' </summary>
     Private Sub frmMain_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        QDBMain.EndSessionCloseConnection()
+        QBDMain.EndSessionCloseConnection()
     End Sub
 
     Private Sub butBrowse_Click(sender As Object, e As EventArgs) Handles butBrowse.Click

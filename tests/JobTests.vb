@@ -184,7 +184,7 @@ Public Class JobTests
     <Fact>
     Sub CloseEndsTheSessionAndClosesTheConnection()
         Main.butClose.PerformClick()
-        Assert.Throws(Of Runtime.InteropServices.COMException)(Sub() QDBMain.qbSessionManager.DoRequests(QDBMain.msgSetRequest))
-        Assert.Throws(Of Runtime.InteropServices.COMException)(Sub() QDBMain.qbSessionManager.BeginSession("", Interop.QBFC13.ENOpenMode.omDontCare))
+        Assert.Throws(Of Runtime.InteropServices.COMException)(Sub() QBDMain.qbSessionManager.DoRequests(QBDMain.msgSetRequest))
+        Assert.Throws(Of Runtime.InteropServices.COMException)(Sub() QBDMain.qbSessionManager.BeginSession("", Interop.QBFC13.ENOpenMode.omDontCare))
     End Sub
 End Class

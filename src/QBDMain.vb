@@ -3,7 +3,7 @@ Imports Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.DateAndTime
 Imports Interop.QBFC13
 
-Module QDBMain
+Module QBDMain
 
 
     ''' <summary>
