@@ -396,7 +396,7 @@ Public Class frmMain
         End Try
     End Sub
 
-    Private Sub Form1_DragDrop(sender As Object, e As DragEventArgs) Handles Me.DragDrop
+    Private Sub frmMain_DragDrop(sender As Object, e As DragEventArgs) Handles Me.DragDrop
         Dim files() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
         ' Exactly one file is accepted. Anything else gets a message, and nothing is read.
         If files.Length = 1 Then
@@ -410,7 +410,7 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub Form1_DragEnter(sender As Object, e As DragEventArgs) Handles Me.DragEnter
+    Private Sub frmMain_DragEnter(sender As Object, e As DragEventArgs) Handles Me.DragEnter
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             e.Effect = DragDropEffects.Copy
         End If
