@@ -58,7 +58,7 @@ Module QBDMain
                     'set the flag to true we support it
                     booFound20 = True
                     'create the message set request object
-                    msgSetRequest = qbSessionManager.CreateMsgSetRequest("US", CShort(2), CShort(0))
+                    msgSetRequest = qbSessionManager.CreateMsgSetRequest("US", 2, 0)
                     Exit For
                 End If
             Next

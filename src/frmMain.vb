@@ -401,8 +401,7 @@ Public Class frmMain
         ' Exactly one file is accepted. Anything else gets a message, and nothing is read.
         If files.Length = 1 Then
             'only deal with a single file
-            Dim SingleFileName As String = files(0)
-            ReadExportFile(SingleFileName)
+            ReadExportFile(files(0))
         Else
             'drag drop multiple files
             MsgBox("Please only drag 1 file")
