@@ -41,7 +41,7 @@ Module QBDAddTime
     ''' Needs an open session in qbSessionManager. If either the employee or the wage item has no
     ''' match, nothing is sent and no message is shown.
     ''' </summary>
-    Public Sub AddTimeEntry(ByVal TimeEntryDate As Date, ByVal SELLATIXEmployeeName As String, ByVal Hours As Decimal, ByVal QBDPayrollItemWage As String, ByVal CustomerListID As Long)
+    Public Sub AddTimeEntry(ByVal TimeEntryDate As Date, ByVal SELLATIXEmployeeName As String, ByVal Hours As Decimal, ByVal QBDPayrollItemWageName As String, ByVal CustomerListID As Long)
         Try
             'this takes elements and adds a time entry to the timesheet for the employee
 
@@ -58,7 +58,7 @@ Module QBDAddTime
             Next
 
             For Each PayrollItemWage In QBDPayrollItemWageList
-                If PayrollItemWage.Name = QBDPayrollItemWage.Trim.ToLower Then
+                If PayrollItemWage.Name = QBDPayrollItemWageName.Trim.ToLower Then
                     PayrollItemWageListID = PayrollItemWage.ListID
                 End If
             Next
